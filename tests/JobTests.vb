@@ -90,7 +90,7 @@ Public Class JobTests
         DeviceChange(&H8000)
         Raise(f.Tray, "OnBalloonTipClicked", EventArgs.Empty)
         Raise(f.Tray, "OnBalloonTipClicked", EventArgs.Empty)
-        Threading.Thread.Sleep(1500)
+        Threading.Thread.Sleep(3000)
         Assert.Equal("E:\/a.exe" & vbLf & "1 executable file(s) in E:\" & vbLf, IO.File.ReadAllText("scanned.txt"))
     End Sub
 

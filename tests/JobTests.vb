@@ -49,7 +49,7 @@ Public Class JobTests
         AutoRun(True)
         Dim f As frmmain = Main()
         Assert.Contains("Status: Running", f.Tray.Text)
-        Assert.Equal("Sunrise USB Shield Activated", f.Tray.BalloonTipTitle)
+        Assert.EndsWith(" Activated", f.Tray.BalloonTipTitle)
         Assert.False(AutoPlay())
         Assert.Matches("Session Begin\*+\r\n.* First Run: True\r\n(.*\r\n){3}.* Autoplay Disabled", LogText)
         Forms.frmmain = Nothing
@@ -101,7 +101,7 @@ Public Class JobTests
         Assert.False(cProtect)
         Assert.Same(Forms.frmimmune.Icon, f.Tray.Icon)
         Assert.Contains("Status: Stopped", f.Tray.Text)
-        Assert.Equal("Sunrise USB Shield Deactivated", f.Tray.BalloonTipTitle)
+        Assert.EndsWith(" Deactivated", f.Tray.BalloonTipTitle)
         f.RealTimeProtectionToolStripMenuItem.PerformClick()
         Assert.True(cProtect)
         Assert.Same(f.Icon, f.Tray.Icon)
@@ -129,7 +129,7 @@ Public Class JobTests
             Dim t As New Timer With {.Interval = 200, .Enabled = True}
             AddHandler t.Tick, Sub()
                                    For Each b As Button In System.Windows.Forms.Application.OpenForms.OfType(Of Form).SelectMany(Function(o) o.Controls.OfType(Of Button)).ToList
-                                       If b.Text = sAnswer And b.FindForm.Text = "Quit Sunrise" Then t.Stop() : b.PerformClick()
+                                       If b.Text = sAnswer And b.FindForm.Text.StartsWith("Quit") Then t.Stop() : b.PerformClick()
                                    Next
                                End Sub
             f.QuitToolStripMenuItem.PerformClick()

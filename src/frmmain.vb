@@ -78,7 +78,7 @@ Public Class frmmain
 
 #Region "Context Menu"
     Private Sub QuitToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuitToolStripMenuItem.Click
-        If MsgBox("Sei sicuro di voler uscire?", vbQuestion + vbYesNo + vbCritical, "Quit Sunrise") = vbYes Then
+        If MsgBox("Sei sicuro di voler uscire?", vbQuestion + vbYesNo, "Quit Sunrise") = vbYes Then
             Me.Close()
         End If
     End Sub
@@ -202,9 +202,9 @@ Public Class frmmain
 
         cMin = cTick / 60
 
-        ' The equality only matches whole minutes, e.g. SchedMinutes = 5 fires at cTick = 300 (300
-        ' / 60 = 5.0); a value of 0 turns the schedule off.
-        If cMin = My.Settings.SchedMinutes And My.Settings.SchedMinutes > 0 Then
+        ' Fires once SchedMinutes have passed, e.g. SchedMinutes = 5 fires at cTick = 300 (300
+        ' / 60 = 5.0), or at once if lowered below cMin; a value of 0 turns the schedule off.
+        If cMin >= My.Settings.SchedMinutes And My.Settings.SchedMinutes > 0 Then
             Console.WriteLine("Scheduled Memory Management Started")
             ManageMemory()
             ' Restart the count so the cleanup repeats every SchedMinutes minutes.

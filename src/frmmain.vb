@@ -9,7 +9,7 @@ Public Class frmmain
     End Sub
 
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmmain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Visible = False
         Me.Hide()
         Me.sOnScan = False
@@ -158,7 +158,7 @@ Public Class frmmain
         DevNotify = mnudev.Checked
     End Sub
 
-    Private Sub VaccinateDrivesToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VaccinateDrivesToolStripMenuItem.Click
+    Private Sub VaccinateDrivesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VaccinateDrivesToolStripMenuItem.Click
         frmimmune.Show()
     End Sub
 

@@ -165,7 +165,7 @@ Public Class frmmain
     Private Sub UnhideFilesAndFoldersInADriveToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UnhideFilesAndFoldersInADriveToolStripMenuItem.Click
         frmunhide.Show()
     End Sub
-    Sub HandleCrash(ByVal s1 As ErrObject, ByVal ex1 As Exception)
+    Sub HandleCrash(ByVal oErr As ErrObject, ByVal ex As Exception)
         ' Closing the form raises FormClosed, which writes the session-end lines to the log.
         Me.Close()
     End Sub

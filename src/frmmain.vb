@@ -59,7 +59,7 @@ Public Class frmmain
 
             End If
             jLog("Attaching to Windows System...")
-            x1.AssignHandle(Me.Handle)
+            DeviceListener.AssignHandle(Me.Handle)
             Tray.Icon = Me.Icon
             cProtect = True
             ' Matches mnudev, which starts unchecked.

@@ -19,7 +19,7 @@ Module modmain
     Public cProtect As Boolean
     Public DevNotify As Boolean
     Public TrayClick As Boolean
-    Public x1 As New clsdevice
+    Public DeviceListener As New clsdevice
     Public Const RunKey As String = "Software\Microsoft\Windows\CurrentVersion\Run"
     Const PolicyKey As String = "HKEY_LOCAL_MACHINE\Software\Microsoft\Windows\CurrentVersion\Policies\Explorer"
     Dim bFirstRun As Boolean
